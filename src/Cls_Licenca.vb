@@ -58,11 +58,11 @@ Public Class Cls_Licenca
     End Function
 
     Public Shared Async Function BaixarFTP(ByVal Chave As String, ByVal CaminhoLocal As String) As Task(Of Boolean)
-        Using VR_Ftp As New AsyncFtpClient("ftp.licencas.example", "<FTP_USUARIO>", "<FTP_SENHA>")
-            VR_Ftp.Config.EncryptionMode = FluentFTP.FtpEncryptionMode.Auto
+        Using VR_Ftp As New AsyncFtpClient(Modulo_FTP.Host, Modulo_FTP.UsuarioFTP, Modulo_FTP.Senha, Modulo_FTP.Porta)
+            VR_Ftp.Config.EncryptionMode = If(Modulo_FTP.SSL, FluentFTP.FtpEncryptionMode.Auto, FluentFTP.FtpEncryptionMode.None)
             VR_Ftp.Config.ConnectTimeout = 8000
             Await VR_Ftp.Connect()
-            Dim VR_CaminhoLicenca As String = "/a3empresarial/licenca/" & Chave & ".lic"
+            Dim VR_CaminhoLicenca As String = Modulo_FTP.PastaLicencas & "/" & Chave & ".lic"
             If Not Await VR_Ftp.FileExists(VR_CaminhoLicenca) Then
                 Return False
             End If

@@ -57,7 +57,7 @@ Public Class Cls_ValidadorLicenca
 
         Try
             Using VR_Rsa As RSA = RSA.Create()
-                VR_Rsa.ImportFromPem(VR_ChavePublicaPem)
+                VR_Rsa.ImportParameters(LicencaModulo.LerChavePublica(Convert.FromBase64String(String.Concat(VR_ChavePublicaPem.Split(vbLf).Where(Function(l) Not l.Contains("-----")).Select(Function(l) l.Trim())))))
 
                 Dim VR_Dados() As Byte = Encoding.UTF8.GetBytes(VR_ConteudoParaValidar)
 

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Net.Http
 Imports System.Net.Http.Headers
 
-Public Class Frm_Fundo
+Public Class Frm_Fundo : Inherits Form
 
     Private ReadOnly Foto As New PictureBox With {.Dock = DockStyle.Fill, .SizeMode = PictureBoxSizeMode.Zoom}
 

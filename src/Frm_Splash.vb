@@ -64,7 +64,7 @@ Public Class Frm_Splash
 
         ' ── Licença ──
         Etapa(20, "VERIFICANDO LICENÇA...")
-        If Not File.Exists("C:\A3Systems\Licença\licenca.lic") Then
+        If Not File.Exists(Frm_Licenca.ARQ_LICENCA) Then
             Etapa(20, "LICENÇA NÃO LOCALIZADA. INFORME A CHAVE DA LICENÇA...")
             Using Frm As New Frm_Licenca
                 If Frm.ShowDialog(Me) <> DialogResult.OK Then

@@ -219,7 +219,7 @@ Public Module LicencaModulo
     End Function
 
     'LÊ A CHAVE PÚBLICA
-    Private Function LerChavePublica(der As Byte()) As RSAParameters
+    Friend Function LerChavePublica(der As Byte()) As RSAParameters
 
         Dim p As Integer = 0
 

@@ -97,7 +97,7 @@ Public Module Mod_PDV
     Public Sub Imprimir(texto As String)
         Dim linhas = (VR_GB_DS_Empresa & vbLf & "TERMINAL " & VR_GB_DS_PDV & " - " &
             Now.ToString("dd/MM/yyyy HH:mm") & vbLf & New String("-"c, VR_GB_NR_Largura) &
-            vbLf & texto).Split(vbLf, StringSplitOptions.None)
+            vbLf & texto).Split({vbLf}, StringSplitOptions.None)
         Dim i As Integer
         Using d As New PrintDocument()
             If VR_GB_NM_Impressora <> "" Then d.PrinterSettings.PrinterName = VR_GB_NM_Impressora

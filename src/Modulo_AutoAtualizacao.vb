@@ -52,7 +52,7 @@ Public Module Modulo_AutoAtualizacao
         Try
             'MANIFESTO: CD|GITLAB|VERSÃO|MSG|ARQUIVO
             Dim VR_Modulo As String() = Nothing
-            For Each VR_L As String In Encoding.UTF8.GetString(Baixar("/a3empresarial/manifesto.txt")).Split(New String() {vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+            For Each VR_L As String In Encoding.UTF8.GetString(Baixar(Modulo_FTP.ArquivoManifesto)).Split(New String() {vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
                 Dim VR_P As String() = VR_L.Split("|"c)
                 If VR_P.Length = 5 AndAlso VR_P(0).Trim().Equals(VR_CD_Sistema, StringComparison.OrdinalIgnoreCase) Then VR_Modulo = VR_P
             Next
@@ -73,7 +73,7 @@ Public Module Modulo_AutoAtualizacao
             Dim VR_Novos As String = Path.Combine(VR_Temporario, "Arquivos")
             Directory.CreateDirectory(VR_Novos)
             Dim VR_Zip As String = Path.Combine(VR_Temporario, VR_Modulo(4).Trim())
-            File.WriteAllBytes(VR_Zip, Baixar("/a3empresarial/modulos".TrimEnd("/"c) & "/" & VR_Modulo(4).Trim()))
+            File.WriteAllBytes(VR_Zip, Baixar(Modulo_FTP.PastaModulosFTP.TrimEnd("/"c) & "/" & VR_Modulo(4).Trim()))
             ZipFile.ExtractToDirectory(VR_Zip, VR_Novos)
 
             Progresso.Report("INSTALANDO A NOVA VERSÃO...")
@@ -116,11 +116,11 @@ Public Module Modulo_AutoAtualizacao
 
     'BAIXA BINÁRIO DO SERVIDOR FTP
     Private Function Baixar(VR_Caminho As String) As Byte()
-        Dim VR_Host As String = "ftp.atualizacoes.example".Replace("ftp://", "").TrimEnd("/"c)
-        Dim VR_Requisicao As FtpWebRequest = DirectCast(WebRequest.Create("ftp://" & VR_Host & ":" & (21).ToString() & If(VR_Caminho.StartsWith("/"), "", "/") & VR_Caminho), FtpWebRequest)
+        Dim VR_Host As String = Modulo_FTP.Host.Replace("ftp://", "").TrimEnd("/"c)
+        Dim VR_Requisicao As FtpWebRequest = DirectCast(WebRequest.Create("ftp://" & VR_Host & ":" & Modulo_FTP.Porta.ToString() & If(VR_Caminho.StartsWith("/"), "", "/") & VR_Caminho), FtpWebRequest)
         VR_Requisicao.Method = "RETR"
-        VR_Requisicao.Credentials = New NetworkCredential("USUARIO_FTP", "SENHA_FTP")
-        VR_Requisicao.EnableSsl = True
+        VR_Requisicao.Credentials = New NetworkCredential(Modulo_FTP.UsuarioFTP, Modulo_FTP.Senha)
+        VR_Requisicao.EnableSsl = Modulo_FTP.SSL
         VR_Requisicao.UsePassive = True
         VR_Requisicao.UseBinary = True
         VR_Requisicao.KeepAlive = False

@@ -43,7 +43,7 @@ Public Module Sessao_PDV
             Dim senha = Perguntar("Senha administrativa", True)
             Using sha As SHA256 = SHA256.Create()
                 ' compara apenas o hash da senha digitada com o hash esperado
-                Dim hash As String = Convert.ToHexString(sha.ComputeHash(Encoding.UTF8.GetBytes(senha)))
+                Dim hash As String = BitConverter.ToString(sha.ComputeHash(Encoding.UTF8.GetBytes(senha))).Replace("-", "")
                 If Not hash = HASH_SENHA_ADMIN Then
                     If senha <> "" Then MsgBox("SENHA ADMINISTRATIVA INCORRETA...", MsgBoxStyle.Exclamation, "CYTERIA")
                     Return False
