@@ -1,9 +1,13 @@
 #!/usr/bin/env bash
 # Starts on this machine what CYTERIA talks to: the database (PostgreSQL with db/), the stand-ins of
-# stubs/ (SQL Server, FTP, file API) and the printer queue (CUPS with cups-pdf). Safe to run again.
+# stubs/ (SQL Server, FTP, file API) and the printer queue (CUPS with cups-pdf). Safe to run again;
+# --recriar rebuilds the database from db/ (the tests do).
 set -e
 cd "$(dirname "$0")/.."
-for s in db/criar.sh stubs/SqlServer/iniciar.sh stubs/Ftp/iniciar.sh stubs/ApiArquivos/iniciar.sh; do
+bash db/criar.sh "$@"
+for s in stubs/SqlServer/iniciar.sh stubs/Ftp/iniciar.sh stubs/ApiArquivos/iniciar.sh; do
     [ -f "$s" ] && bash "$s"
 done
-true
+# The printer: Debian's CUPS with cups-pdf (queue CUPS-PDF; the PDFs land in the user's ~/PDF).
+pgrep -x cupsd >/dev/null || { cupsd; sleep 1; }
+lpstat -p CUPS-PDF >/dev/null 2>&1 || lpadmin -p CUPS-PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null
