@@ -118,3 +118,24 @@ Public Module Ui
         If faltam > 0 Then Throw New Exception(faltam & " tela(s) esperada(s) não apareceram; mensagens: " & String.Join(" | ", Mensagens))
     End Sub
 End Module
+
+''' <summary>The printer's output: CUPS with cups-pdf writes each job as a PDF in ~/PDF.</summary>
+Public Module Impressora
+    Private ReadOnly Pasta As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+
+    ''' <summary>Waits for a PDF printed since the given moment that holds the text; returns its text.</summary>
+    Public Function Impresso(desde As Date, texto As String, Optional segundos As Integer = 30) As String
+        Dim limite = Now.AddSeconds(segundos)
+        Do
+            For Each arq In If(Directory.Exists(Pasta), New DirectoryInfo(Pasta).GetFiles("*.pdf"), {}).Where(Function(a) a.LastWriteTime >= desde.AddSeconds(-1))
+                Using p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & arq.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                    Dim t = p.StandardOutput.ReadToEnd()
+                    p.WaitForExit()
+                    If t.Contains(texto) Then Return t
+                End Using
+            Next
+            If Now > limite Then Throw New TimeoutException("nada impresso com " & texto)
+            Thread.Sleep(300)
+        Loop
+    End Function
+End Module
