@@ -5,9 +5,9 @@
 set -e
 cd "$(dirname "$0")/.."
 bash db/criar.sh "$@"
-for s in stubs/SqlServer/iniciar.sh stubs/Ftp/iniciar.sh stubs/ApiArquivos/iniciar.sh; do
-    [ -f "$s" ] && bash "$s"
-done
+bash stubs/SqlServer/iniciar.sh
+bash stubs/Ftp/iniciar.sh
+bash stubs/ApiArquivos/iniciar.sh
 # The printer: Debian's CUPS with cups-pdf (queue CUPS-PDF; the PDFs land in the user's ~/PDF).
 pgrep -x cupsd >/dev/null || { cupsd; sleep 1; }
 lpstat -p CUPS-PDF >/dev/null 2>&1 || lpadmin -p CUPS-PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null
