@@ -60,6 +60,7 @@ Public Class Frm_FechCx
             Me.Fechado = VR_GB_ID_Caixa
             VR_GB_ID_Caixa = 0
             Resultado()
+            Imprimir(Cupom)
         End If
     End Sub
 

@@ -128,7 +128,7 @@ Public Module Impressora
         Dim limite = Now.AddSeconds(segundos)
         Do
             For Each arq In If(Directory.Exists(Pasta), New DirectoryInfo(Pasta).GetFiles("*.pdf"), {}).Where(Function(a) a.LastWriteTime >= desde.AddSeconds(-1))
-                Using p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & arq.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                Using p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & arq.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8})
                     Dim t = p.StandardOutput.ReadToEnd()
                     p.WaitForExit()
                     If t.Contains(texto) Then Return t
