@@ -117,12 +117,8 @@ Partial Public NotInheritable Class Cls_Arquivo
         If Not IO.File.Exists(VR_DS_CAMINHO) Then
             Throw New FileNotFoundException("O ARQUIVO NÃO FOI LOCALIZADO.", VR_DS_CAMINHO)
         End If
-        ' UseShellExecute must be True for a document path to open in its associated program,
-        ' because .NET defaults it to False.
-        Process.Start(New ProcessStartInfo() With {
-            .FileName = VR_DS_CAMINHO,
-            .UseShellExecute = True
-        })
+        ' The document opens in its associated program (Mod_BD.Abrir).
+        Mod_BD.Abrir(VR_DS_CAMINHO)
     End Sub
     Public Shared Sub ExcluirLocal(ByVal VR_DS_PASTA_RAIZ As String, ByVal VR_DT_INCLU As Date, ByVal VR_ID_ARQUIVO As Integer, ByVal VR_DS_EXTEN As String)
         Dim VR_DS_CAMINHO As String = MontarCaminhoLocal(VR_DS_PASTA_RAIZ, VR_DT_INCLU, VR_ID_ARQUIVO, VR_DS_EXTEN)
@@ -189,12 +185,7 @@ Partial Public NotInheritable Class Cls_Arquivo
         )
 
         ' The process is started only after the download has finished and its streams are closed.
-        Process.Start(
-            New ProcessStartInfo() With {
-            .FileName = VR_DS_CAMINHO_TEMP,
-            .UseShellExecute = True
-        }
-        )
+        Mod_BD.Abrir(VR_DS_CAMINHO_TEMP)
     End Function
     Public Shared Async Function ExcluirAPIAsync(ByVal VR_DS_URL_API As String, ByVal VR_DS_TOKEN_API As String, ByVal VR_DT_INCLU As Date, ByVal VR_ID_ARQUIVO As Integer, ByVal VR_DS_EXTEN As String) As Task
         If String.IsNullOrWhiteSpace(VR_DS_URL_API) Then

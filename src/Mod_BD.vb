@@ -155,7 +155,15 @@ Public Module Mod_BD
         Next
         Dim arq As String = IO.Path.Combine(IO.Path.GetTempPath, nome & Now.ToString("_yyyyMMdd_HHmmss") & ".csv")
         IO.File.WriteAllText(arq, sb.ToString, Encoding.UTF8)
-        Process.Start(New ProcessStartInfo(arq) With {.UseShellExecute = True})
+        Abrir(arq)
+    End Sub
+
+    ' === Abre o arquivo no programa associado da área de trabalho ===
+    ' (fora do Windows o Mono não chega ao xdg-open pelo UseShellExecute, então ele é chamado direto)
+    Public Sub Abrir(arq As String)
+        Process.Start(If(Environment.OSVersion.Platform = PlatformID.Unix,
+            New ProcessStartInfo("xdg-open", """" & arq & """") With {.UseShellExecute = False},
+            New ProcessStartInfo(arq) With {.UseShellExecute = True}))
     End Sub
 
     ' === Popula a grade a partir de uma tabela já carregada numa consulta
