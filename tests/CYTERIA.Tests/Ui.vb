@@ -19,20 +19,27 @@ Public Module Ui
 
     Private Sub Iniciar()
         If Alvo IsNot Nothing Then Return
-        Dim pronto As New ManualResetEvent(False)
+        Dim pronto As New ManualResetEvent(False), falha As Exception = Nothing
         Dim t As New Thread(Sub()
-                                Alvo = New Control()
-                                Alvo.CreateControl()
-                                Dim h = Alvo.Handle
-                                Relogio = New Windows.Forms.Timer With {.Interval = 50, .Enabled = True}
-                                AddHandler Relogio.Tick, AddressOf Vigiar
+                                Try
+                                    Alvo = New Control()
+                                    Alvo.CreateControl()
+                                    Dim h = Alvo.Handle
+                                    Relogio = New Windows.Forms.Timer With {.Interval = 50, .Enabled = True}
+                                    AddHandler Relogio.Tick, AddressOf Vigiar
+                                Catch ex As Exception
+                                    falha = ex
+                                End Try
                                 pronto.Set()
-                                Application.Run()
+                                If falha Is Nothing Then Application.Run()
                             End Sub)
         t.IsBackground = True
         t.SetApartmentState(ApartmentState.STA)
         t.Start()
-        pronto.WaitOne()
+        If Not pronto.WaitOne(30000) OrElse falha IsNot Nothing Then
+            Alvo = Nothing
+            Throw New InvalidOperationException("a linha de execução das telas não iniciou", falha)
+        End If
     End Sub
 
     Private Function Texto(f As Form) As String
