@@ -118,7 +118,7 @@ Public Module Teclado
         ' closes.
         AddHandler f.FormClosed, Sub()
                                      timer.Dispose()
-                                     jan.Close()
+                                     jan.Dispose()
                                  End Sub
     End Sub
 

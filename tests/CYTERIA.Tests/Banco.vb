@@ -58,6 +58,7 @@ Public Module Banco
         Mod_PDV.VR_GB_ID_UserSis = 0
         Mod_PDV.VR_GB_ID_Caixa = 0
         Mod_PDV.VR_GB_IN_Touch = False
+        Mod_PDV.VR_GB_TP_PDV = tipo
     End Sub
 
     ''' <summary>Signs the operator in through the station's login procedure.</summary>

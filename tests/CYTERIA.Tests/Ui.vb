@@ -16,6 +16,7 @@ Public Module Ui
     Private Alvo As Control
     Private Relogio As Windows.Forms.Timer
     Private Pendente As Boolean
+    Private ErroPasso As Exception
 
     Private Sub Iniciar()
         If Alvo IsNot Nothing Then Return
@@ -59,7 +60,13 @@ Public Module Ui
         Pendente = True
         Alvo.BeginInvoke(Sub()
                              Pendente = False
-                             passo.Item2.Invoke(alvoForm)
+                             Try
+                                 passo.Item2.Invoke(alvoForm)
+                             Catch ex As Exception
+                                 ' The first failure on a screen closes it and is the one reported.
+                                 If ErroPasso Is Nothing Then ErroPasso = ex
+                                 alvoForm.Close()
+                             End Try
                          End Sub)
     End Sub
 
@@ -94,6 +101,7 @@ Public Module Ui
         Alvo.Invoke(Sub()
                         Fila.Clear()
                         Mensagens.Clear()
+                        ErroPasso = Nothing
                     End Sub)
         Alvo.BeginInvoke(Sub()
                              Try
@@ -119,8 +127,9 @@ Public Module Ui
                             End Sub)
                 If fim.WaitOne(500) Then Exit For
             Next
-            Throw New TimeoutException("o teste não terminou; telas abertas: " & abertas & "; mensagens: " & String.Join(" | ", Mensagens))
+            Throw New TimeoutException("o teste não terminou; telas abertas: " & abertas & "; mensagens: " & String.Join(" | ", Mensagens), ErroPasso)
         End If
+        If ErroPasso IsNot Nothing Then ExceptionDispatchInfo.Capture(ErroPasso).Throw()
         If erro IsNot Nothing Then ExceptionDispatchInfo.Capture(erro).Throw()
         If faltam > 0 Then Throw New Exception(faltam & " tela(s) esperada(s) não apareceram; mensagens: " & String.Join(" | ", Mensagens))
     End Sub
