@@ -102,9 +102,12 @@ Public Module Mod_PDV
         Using d As New PrintDocument()
             If VR_GB_NM_Impressora <> "" Then d.PrinterSettings.PrinterName = VR_GB_NM_Impressora
             AddHandler d.PrintPage, Sub(s, e)
+                                        ' In points, as Mono draws a printer page whatever the unit; the
+                                        ' margins come in hundredths of an inch.
+                                        e.Graphics.PageUnit = GraphicsUnit.Point
                                         Using f As New Font("Courier New", 8)
                                             Dim y As Single
-                                            While i < linhas.Length AndAlso y < e.MarginBounds.Bottom
+                                            While i < linhas.Length AndAlso y < e.MarginBounds.Bottom * 0.72F
                                                 e.Graphics.DrawString(linhas(i), f, Brushes.Black, 5, y)
                                                 y += f.GetHeight(e.Graphics) : i += 1
                                             End While

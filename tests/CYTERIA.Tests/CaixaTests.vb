@@ -213,6 +213,8 @@ Public Class CaixaTests
         Dim texto = Impressora.Impresso(desde, "LINHA 300")
         Assert.Contains("LINHA 001", texto)
         Assert.True(texto.Split(ChrW(12)).Length > 2, "uma página só")
+        ' No line is lost where a page ends.
+        Assert.Equal(300, Regex.Matches(texto, "LINHA \d{3}").Count)
     End Sub
 
 End Class
