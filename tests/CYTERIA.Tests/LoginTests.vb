@@ -34,7 +34,8 @@ Public Class LoginTests
         Assert.True(gravou)
         Assert.Contains("CONEXÃO OK. TERMINAIS CADASTRADOS: 1", status)
         Assert.Equal({"CONFIGURAÇÃO GRAVADA..."}, Ui.Mensagens)
-        Using k = Registry.CurrentUser.OpenSubKey("DravoLia\CYTERIA")
+        Dim chave = GetType(Sessao_PDV).GetField("CHAVE", BindingFlags.NonPublic Or BindingFlags.Static).GetRawConstantValue()
+        Using k = Registry.CurrentUser.OpenSubKey(CStr(chave))
             Assert.NotEqual("cyteria", k.GetValue("Senha"))
         End Using
         Assert.Equal(Banco.Nome, Sessao_PDV.Ler("Banco"))
