@@ -1,33 +1,14 @@
 Imports System.Reflection
-Imports System.Runtime.ExceptionServices
 
 Public Class HotelTests
-    Private Shared Erro As Exception, Imprimiu As Date, Visto As String, Antes As Integer
+    Private Shared Imprimiu As Date, Visto As String, Antes As Integer
 
-    ' Opens a screen as the program does, with the test's part queued for it; the first failure met
-    ' on a screen closes that screen and is the one reported.
+    ' Opens a screen as the program does, with the test's part queued for it.
     Private Shared Sub Abrir(Of T As Form)(parte As Action(Of T), abrir As Action)
-        Erro = Nothing
-        Try
-            Ui.Rodar(
-                Sub()
-                    Na(parte)
-                    abrir()
-                End Sub)
-        Finally
-            If Erro IsNot Nothing Then ExceptionDispatchInfo.Capture(Erro).Throw()
-        End Try
-    End Sub
-
-    Private Shared Sub Na(Of T As Form)(parte As Action(Of T))
-        Ui.Quando(Of T)(
-            Sub(f)
-                Try
-                    parte(f)
-                Catch ex As Exception
-                    If Erro Is Nothing Then Erro = ex
-                    f.Close()
-                End Try
+        Ui.Rodar(
+            Sub()
+                Ui.Quando(parte)
+                abrir()
             End Sub)
     End Sub
 
@@ -121,7 +102,7 @@ Public Class HotelTests
         Assert.Equal("MARIA SILVA 11122233344 HÓSPEDE CARREGADO...", f.TXT_NM_Hospede.Text & " " & f.TXT_CPF.Text & " " & f.TXT_Status.Text)
         f.MSK_DT_Nascimento.Text = "07/03/1985"
         Assert.Equal("HÓSPEDE GRAVADO...", gravar("MARIA SILVA", ""))
-        Na(Of Frm_Pesquisa)(
+        Ui.Quando(Of Frm_Pesquisa)(
             Sub(p)
                 Assert.Equal("NENHUM REGISTRO LOCALIZADO...", Localizar(p, "ZZZ"))
                 Assert.Equal("MARIA SILVA 11122233344", Localizar(p, "111222"))
@@ -158,7 +139,7 @@ Public Class HotelTests
     Private Shared Sub Quartos(m As Frm_Menu)
         Const Contas = "Todos (4)|Livres (1)|Ocupados (1)|Limpeza (1)|Manutenção (1)|4 quartos · ocupação 25%: "
         Assert.Equal(Contas & "101 LIVRE|102 LIMPEZA|201 MANUTENCAO|202 OCUPADO MARIA SILVA", Quadro(m))
-        Na(Of Frm_ConsPreco)(Sub(c) c.Close())
+        Ui.Quando(Of Frm_ConsPreco)(Sub(c) c.Close())
         Tecla(m.TXT_Numero, Keys.F10)
         m.RB_Limpeza.Checked = True
         Assert.Equal(Contas & "102 LIMPEZA", Quadro(m))
@@ -190,9 +171,9 @@ Public Class HotelTests
         Banco.Entrar()
         Abrir(Of Frm_Menu)(
             Sub(m)
-                Na(Of Frm_AbertCx)(Sub(a) a.Btn_Abrir.PerformClick())
+                Ui.Quando(Of Frm_AbertCx)(Sub(a) a.Btn_Abrir.PerformClick())
                 Tecla(m.TXT_Numero, Keys.F7)
-                Na(Of Frm_Hospd)(AddressOf Hospedar)
+                Ui.Quando(Of Frm_Hospd)(AddressOf Hospedar)
                 Tecla(m.TXT_Numero, Keys.Enter, "101")
                 Assert.EndsWith("101 LIMPEZA|102 LIMPEZA|201 MANUTENCAO|202 LIVRE", Quadro(m))
                 m.Close()
@@ -229,7 +210,7 @@ Public Class HotelTests
         Status(h, Keys.Enter, "11122233344")
         Assert.Equal("ERRO: HÓSPEDE JÁ ESTÁ NA LISTA...", Status(h, Keys.F2))
         Ui.Msg(DialogResult.Yes)
-        Na(Of Frm_CadHosp)(
+        Ui.Quando(Of Frm_CadHosp)(
             Sub(c)
                 Assert.Equal("NOVO 55566677788", c.TXT_ID_Hospede.Text & " " & c.TXT_CPF.Text)
                 c.TXT_NM_Hospede.Text = "CARLOS LIMA"
@@ -255,13 +236,13 @@ Public Class HotelTests
         Status(h, Keys.Enter, "1", h.TXT_ID_Item)
         Assert.Equal("AGUA MINERAL 4,00", h.TXT_DS_Item.Text & " " & h.TXT_VL_Unitario.Text)
         Assert.Equal("ITEM LANÇADO: AGUA MINERAL...", Status(h, Keys.Enter, "2", h.TXT_Qtd))
-        Na(Of Frm_Pesquisa)(Sub(p) Assert.Equal("REFRIGERANTE 7,50", Localizar(p, "REFRI", True)))
+        Ui.Quando(Of Frm_Pesquisa)(Sub(p) Assert.Equal("REFRIGERANTE 7,50", Localizar(p, "REFRI", True)))
         h.Btn_BuscarItem.PerformClick()
         Status(h, Keys.F2)
         Assert.Equal("1 x 150,00 = 150,00|15,50|165,50|0,00|165,50", Conta(h))
         ' The reversal takes the supervisor's password and a reason.
         h.DGV_Consumo.CurrentCell = h.DGV_Consumo.Rows(1).Cells("Item")
-        Na(Of Frm_Supervisor)(
+        Ui.Quando(Of Frm_Supervisor)(
             Sub(s)
                 s.TXT_Senha.Text = "9999"
                 s.Btn_OK.PerformClick()
@@ -277,7 +258,7 @@ Public Class HotelTests
         Ui.Msg(DialogResult.Yes)
         Assert.Equal("ERRO: HÁ SALDO A RECEBER DE R$ 158,00. RECEBA ANTES DO CHECK-OUT...", Status(h, Keys.F4))
         ' Payment: a card cannot pass the balance; cash gives change and records the balance.
-        Na(Of Frm_Recb)(
+        Ui.Quando(Of Frm_Recb)(
             Sub(r)
                 Assert.Equal("Saldo à Receber: R$ 158,00 158,00", r.LBL_Saldo.Text & " " & r.TXT_Valor.Text)
                 r.CB_TpPagto.SelectedValue = 2 : r.TXT_Valor.Text = "200,00" : r.Btn_Confirmar.PerformClick()
