@@ -65,6 +65,7 @@ Public Class Ctl_Teclado : Inherits Panel
                 Case "APAGAR", "ESPAÇO"
                     b.BackColor = Color.FromArgb(211, 214, 221)
             End Select
+            b.Tag = b.Font ' the font as designed; Caber shrinks from it
             AddHandler b.Click, AddressOf Clicou
             Controls.Add(b)
         Next
@@ -93,10 +94,23 @@ Public Class Ctl_Teclado : Inherits Panel
                 Dim larg As Double = (ClientSize.Width - 8) * Peso(k) / total
                 ' Index idx assumes no control other than the keys was added to the panel.
                 Controls(idx).SetBounds(CInt(x) + 3, CInt(4 + li * altLinha) + 3, CInt(larg) - 6, CInt(altLinha) - 6)
+                If Environment.OSVersion.Platform = PlatformID.Unix Then Caber(Controls(idx))
                 x += larg
                 idx += 1
             Next
         Next
+    End Sub
+
+    ' Off Windows, Mono draws no label on a key whose line doesn't fit 4 px inside each side, and
+    ' breaks a long word into lines it can't show: there the font shrinks until the label fits.
+    Private Sub Caber(b As Control)
+        Dim fonte As Font = DirectCast(b.Tag, Font), tam As Single = fonte.Size
+        Do
+            b.Font = New Font(fonte.FontFamily, tam, fonte.Style)
+            Dim t As Size = TextRenderer.MeasureText(b.Text, b.Font)
+            If tam <= 6 OrElse (t.Width <= b.Width - 8 AndAlso t.Height <= b.Height - 8) Then Exit Do
+            tam -= 1
+        Loop
     End Sub
 
     Private Sub Clicou(sender As Object, e As EventArgs)

@@ -104,8 +104,9 @@ Public Module Teclado
                                    ' Focus moved to another field, so the suppression ends.
                                    If a IsNot focado Then focado = Nothing
                                    ' Shown only for an editable text field of this form, while the
-                                   ' form is active and not suppressed.
-                                   Dim querVisivel As Boolean = a IsNot Nothing AndAlso Not a.ReadOnly AndAlso focado Is Nothing AndAlso Form.ActiveForm Is f
+                                   ' form (or the keyboard, which a window manager may activate on a
+                                   ' tap) is active and not suppressed.
+                                   Dim querVisivel As Boolean = a IsNot Nothing AndAlso Not a.ReadOnly AndAlso focado Is Nothing AndAlso (Form.ActiveForm Is f OrElse Form.ActiveForm Is jan)
 
                                    ' Assigned only on change, so the 200 ms tick does not keep
                                    ' re-showing the window.

@@ -288,8 +288,12 @@ Public Class HotelTests
                 Ativar(f)
                 f.Btn_Novo.PerformClick()
                 Ui.Esperar(Function() teclado() IsNot Nothing, 5)
-                Teclar(teclado().Controls(0), "A", "N", "A", "ESPAÇO", "L")
-                Assert.Equal("ANA L", f.TXT_NM_Hospede.Text)
+                ' A tap activates the keyboard's window, as a window manager does: it stays up and types.
+                Dim k = teclado(), ate = Now.AddSeconds(1)
+                Ativar(k)
+                Ui.Esperar(Function() Now > ate)
+                Teclar(k.Controls(0), "A", "N", "A", "ESPAÇO", "L")
+                Assert.Equal("True ANA L", k.Visible & " " & f.TXT_NM_Hospede.Text)
                 f.Btn_Salvar.Focus()
                 Ui.Esperar(Function() teclado() Is Nothing, 5)
                 f.Close()
@@ -308,6 +312,14 @@ Public Class HotelTests
         Assert.Equal("True True False Nº da comanda", m.Teclado1.Visible & " " & m.Pnl_Loja.Visible & " " & m.flpQuartos.Visible & " " & m.L_Numero.Text)
         Ui.Msg() : m.Btn_LojaReceber.PerformClick()
         Ui.Msg() : Tecla(m.TXT_Numero, Keys.F6)
+        ' Every key of the keypad shows its label: pixels unlike the key's colour around its centre.
+        For Each b As Control In m.Teclado1.Controls
+            Using bmp As New Drawing.Bitmap(b.Width, b.Height)
+                b.DrawToBitmap(bmp, New Drawing.Rectangle(0, 0, b.Width, b.Height))
+                Dim tinta = Enumerable.Range(0, b.Width \ 2).Count(Function(x) bmp.GetPixel(b.Width \ 4 + x, b.Height \ 2).ToArgb <> b.BackColor.ToArgb)
+                Assert.True(tinta > 0, "tecla sem rótulo: " & b.Text)
+            End Using
+        Next
         Ativar(m)
         Teclar(m.Teclado1, "1", "3", "APAGAR", "2")
         Assert.Equal("12", m.TXT_Numero.Text)
