@@ -42,11 +42,9 @@ Public Class HotelTests
     End Sub
 
     ' No window manager runs under Xvfb, so no window becomes active; this tells it as one does.
-    Private Declare Function XOpenDisplay Lib "libX11" (n As IntPtr) As IntPtr
     Private Declare Function XDefaultRootWindow Lib "libX11" (d As IntPtr) As IntPtr
     Private Declare Function XInternAtom Lib "libX11" (d As IntPtr, n As String, s As Boolean) As IntPtr
     Private Declare Function XChangeProperty Lib "libX11" (d As IntPtr, w As IntPtr, p As IntPtr, t As IntPtr, f As Integer, m As Integer, ByRef v As IntPtr, n As Integer) As Integer
-    Private Declare Function XCloseDisplay Lib "libX11" (d As IntPtr) As Integer
     Private Shared Sub Ativar(f As Form)
         Dim d = XOpenDisplay(IntPtr.Zero), id = f.Handle
         XChangeProperty(d, XDefaultRootWindow(d), XInternAtom(d, "_NET_ACTIVE_WINDOW", False), New IntPtr(33), 32, 0, id, 1)

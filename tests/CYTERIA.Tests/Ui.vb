@@ -18,8 +18,37 @@ Public Module Ui
     Private Pendente As Boolean
     Private ErroPasso As Exception
 
+    Friend Declare Function XOpenDisplay Lib "libX11" (n As IntPtr) As IntPtr
+    Friend Declare Function XCloseDisplay Lib "libX11" (d As IntPtr) As Integer
+    Private LimiteTela As Date
+
+    ' On a freshly started machine (CI) the test run could not open the display at first, and Mono
+    ' keeps a failed start of its X driver for the whole run: the display is awaited before any form.
+    Private Sub EsperarTela()
+        If LimiteTela = Nothing Then LimiteTela = Now.AddMinutes(4)
+        Do
+            Dim d = XOpenDisplay(IntPtr.Zero)
+            If d <> IntPtr.Zero Then XCloseDisplay(d) : Return
+            If Now > LimiteTela Then Exit Do
+            Thread.Sleep(1000)
+        Loop
+        Dim xa = Environment.GetEnvironmentVariable("XAUTHORITY"), lista = ""
+        Try
+            Using p = Process.Start(New ProcessStartInfo("xauth", "list") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+                lista = p.StandardOutput.ReadToEnd() & p.StandardError.ReadToEnd()
+            End Using
+        Catch ex As Exception
+            lista = ex.Message
+        End Try
+        Throw New InvalidOperationException("a tela X não abre: DISPLAY=" & Environment.GetEnvironmentVariable("DISPLAY") &
+            ", XAUTHORITY=" & xa & If(File.Exists(xa), "", " (ausente)") & ", máquina " & Environment.MachineName &
+            ", sockets: " & String.Join(" ", If(Directory.Exists("/tmp/.X11-unix"), Directory.GetFileSystemEntries("/tmp/.X11-unix"), {})) &
+            ", xauth list: " & lista)
+    End Sub
+
     Private Sub Iniciar()
         If Alvo IsNot Nothing Then Return
+        EsperarTela()
         Dim pronto As New ManualResetEvent(False), falha As Exception = Nothing
         Dim t As New Thread(Sub()
                                 Try
