@@ -244,7 +244,13 @@ Partial Public NotInheritable Class Cls_Arquivo
         ' file afterwards.
         Dim VR_NR_TAMANHO As Long = ObterTamanho(VR_DS_ARQUIVO_ORIGEM)
         Dim VR_DS_HASH As String = CalcularHash(VR_DS_ARQUIVO_ORIGEM)
-        Await CopiarArquivoLocalAsync(VR_DS_ARQUIVO_ORIGEM, VR_DS_CAMINHO_DESTINO, VR_PROGRESSO)
+        Try
+            Await CopiarArquivoLocalAsync(VR_DS_ARQUIVO_ORIGEM, VR_DS_CAMINHO_DESTINO, VR_PROGRESSO)
+        Catch
+            ' A copy that stops partway leaves no partial file under this ID.
+            If IO.File.Exists(VR_DS_CAMINHO_DESTINO) Then IO.File.Delete(VR_DS_CAMINHO_DESTINO)
+            Throw
+        End Try
         ' The destination streams are already closed here, so the length read is the final one.
         ' Size is checked first because it is cheap; the hash needs a full reread.
         Dim VR_NR_TAMANHO_DESTINO As Long = ObterTamanho(VR_DS_CAMINHO_DESTINO)

@@ -75,10 +75,10 @@ Public Class Frm_Fundo : Inherits Form
             bytes = Await Task.Run(Function() File.ReadAllBytes(arqPath))
         End If
 
-        Using ms As New MemoryStream(bytes)
+        Using ms As New MemoryStream(bytes), img As Image = Image.FromStream(ms)
             ' Image.FromStream needs its stream open for the image's lifetime, so copying into a
-            ' new Bitmap lets the MemoryStream be disposed here.
-            Return New Bitmap(Image.FromStream(ms))
+            ' new Bitmap lets the MemoryStream and the first image be disposed here.
+            Return New Bitmap(img)
         End Using
 
     End Function

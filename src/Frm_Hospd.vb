@@ -427,8 +427,8 @@ Public Class Frm_Hospd
                                                                "@VR_ID_Hospedagem", NovaID)
         ' The argument is True only when no step returned a message starting with "ERRO". The
         ' first failure decides it for the whole check-in, including guests already added in the
-        ' loop.
-        Mod_BD.FimTran(Not Erro.StartsWith("ERRO"))
+        ' loop. A commit that fails gives its own error.
+        Erro = If(Mod_BD.FimTran(Not Erro.StartsWith("ERRO")), Erro)
 
         If Mod_BD.Avisa(TXT_Status, If(Erro.StartsWith("ERRO"), Erro, "CHECK-IN REALIZADO. JÁ PODE RECEBER (F5)...")) Then
             ' ID_Hosp changes only on success, and that switches Carregar into occupied mode. On

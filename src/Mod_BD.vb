@@ -77,17 +77,20 @@ Public Module Mod_BD
         Tran = Con.BeginTransaction
     End Sub
 
-    Public Sub FimTran(ok As Boolean)
+    ' Devolve o erro do commit, ou Nothing.
+    Public Function FimTran(ok As Boolean) As String
+        FimTran = Nothing
         Try
             If ok Then
                 Tran.Commit()
             Else
                 Tran.Rollback()
             End If
-        Catch
+        Catch ex As Exception
+            If ok Then FimTran = "ERRO: " & ex.Message
         End Try
         Tran = Nothing
-    End Sub
+    End Function
 
     ' === Lê o parâmetro de saída do último procedimento ===
     Public Function Saida(nome As String) As Object
@@ -122,6 +125,7 @@ Public Module Mod_BD
     ' === Preenche um combo com uma consulta ===
     Public Sub Combo(cb As ComboBox, sql As String, ParamArray p() As Object)
         Dim dt As DataTable = Tabela(sql, p)
+        If dt.Columns.Count < 2 Then Return
         cb.DataSource = Nothing
         cb.ValueMember = dt.Columns(0).ColumnName
         cb.DisplayMember = dt.Columns(1).ColumnName

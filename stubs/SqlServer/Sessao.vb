@@ -153,6 +153,11 @@ Class Sessao
         Dim curto = nome.Split("."c).Last().Trim("["c, "]"c, """"c)
         Select Case curto.ToLowerInvariant()
             Case "sp_executesql"
+                If CStr(ps(0).Valor).Equals("set @out = @@trancount", StringComparison.OrdinalIgnoreCase) Then
+                    ' SqlClient asks the transaction level after a failed commit.
+                    o.Ret(0) : o.RetVal(2, ps(2).Nome, New Coluna With {.Tipo = &H26, .Tam = 4}, If(tx Is Nothing, 0, 1)) : o.Done(&HFE, 0, 0, 0)
+                    Return
+                End If
                 Dim pars As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
                 For Each p In ps.Skip(2) : pars(p.Nome) = p.Valor : Next
                 Executar(CStr(ps(0).Valor), pars, True)
@@ -362,6 +367,7 @@ Class Sessao
             End If
             o.Done(&HFD, 0, 0, 0)
         Catch ex As Exception
+            If req = 7 Then tx = Nothing ' a failed commit has rolled the transaction back
             Falha(ex, &HFD)
         End Try
     End Sub

@@ -94,6 +94,9 @@ Public Class HotelTests
         Assert.Equal("ERRO: INFORME O NOME DO HÓSPEDE...", gravar("", "PASS99"))
         f.CB_Conveniada.SelectedValue = 1
         Assert.Equal("HÓSPEDE GRAVADO...3", gravar("PEDRO ALVES", "PASS99") & f.TXT_ID_Hospede.Text)
+        ' A code typed without Enter is not the guest on screen: nothing is saved over it.
+        f.TXT_ID_Hospede.Text = "1"
+        Assert.Equal("ERRO: CLIQUE EM NOVO OU BUSQUE UM HÓSPEDE...", gravar("PEDRO ALVES", "PASS99"))
         Tecla(f.TXT_ID_Hospede, Keys.Enter, "99")
         Assert.Equal("ERRO: HÓSPEDE NÃO ENCONTRADO...", f.TXT_Status.Text)
         Tecla(f.TXT_ID_Hospede, Keys.Enter, "1")
@@ -225,6 +228,11 @@ Public Class HotelTests
         Banco.Executar("UPDATE GH_Hospede SET IN_Inativo = 1 WHERE ID_Hospede = 3")
         Assert.Equal("ERRO: HÓSPEDE NÃO ENCONTRADO OU INATIVO...0|0|LIVRE", Status(h, Keys.F4) & gravado())
         Banco.Executar("UPDATE GH_Hospede SET IN_Inativo = 0 WHERE ID_Hospede = 3")
+        ' The commit itself fails (a deferred check of the database): the check-in is not shown as done.
+        Banco.Executar("ALTER TABLE GH_HospedagemHospede ADD CONSTRAINT FK_Teste FOREIGN KEY (ID_Hospede) REFERENCES GC_Usuarios DEFERRABLE INITIALLY DEFERRED NOT VALID")
+        Assert.StartsWith("ERRO: insert or update on table ""gh_hospedagemhospede"" violates foreign key constraint ""fk_teste""", Status(h, Keys.F4))
+        Assert.Equal("0|0|LIVRE", gravado())
+        Banco.Executar("ALTER TABLE GH_HospedagemHospede DROP CONSTRAINT FK_Teste")
         Assert.Equal("CHECK-IN REALIZADO. JÁ PODE RECEBER (F5)...1|2|OCUPADO", Status(h, Keys.F4) & gravado())
         Assert.Equal("1", Linhas("SELECT ID_Hospede FROM GH_HospedagemHospede WHERE IN_Responsavel = 1"))
         Assert.Equal("Hospedagem: QUARTO: 101  (OCUPADO) Conta: CONVENIADA", h.Text & " " & h.GB_Conta.Text)
@@ -255,10 +263,12 @@ Public Class HotelTests
         Assert.Equal("1 x 150,00 = 150,00|8,00|158,00|0,00|158,00", Conta(h))
         Ui.Msg(DialogResult.Yes)
         Assert.Equal("ERRO: HÁ SALDO A RECEBER DE R$ 158,00. RECEBA ANTES DO CHECK-OUT...", Status(h, Keys.F4))
-        ' Payment: a card cannot pass the balance; cash gives change and records the balance.
+        ' Payment: no amount is refused, a card cannot pass the balance; cash gives change and records the balance.
         Ui.Quando(Of Frm_Recb)(
             Sub(r)
                 Assert.Equal("Saldo à Receber: R$ 158,00 158,00", r.LBL_Saldo.Text & " " & r.TXT_Valor.Text)
+                r.CB_TpPagto.SelectedValue = 2 : r.TXT_Valor.Text = "" : r.Btn_Confirmar.PerformClick()
+                Assert.Equal("ERRO: INFORME UM VALOR MAIOR QUE ZERO...", r.TXT_Status.Text)
                 r.CB_TpPagto.SelectedValue = 2 : r.TXT_Valor.Text = "200,00" : r.Btn_Confirmar.PerformClick()
                 Assert.Equal("ERRO: VALOR MAIOR QUE O SALDO. TROCO SÓ EM DINHEIRO... Troco: 0,00", r.TXT_Status.Text & " " & r.LBL_Troco.Text)
                 r.CB_TpPagto.SelectedValue = 1
