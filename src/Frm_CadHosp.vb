@@ -123,9 +123,9 @@ Public Class Frm_CadHosp
 
     Private Sub Btn_excluir_Click() Handles Btn_excluir.Click
 
-        ' Delete needs a loaded row. A new entry, or a code typed without pressing Enter, has no
-        ' Atual.
-        If Atual Is Nothing Then Return
+        ' Delete needs a loaded row whose code is on screen. A new entry, or a code typed without
+        ' pressing Enter, is not it.
+        If Atual Is Nothing OrElse TXT_ID_Hospede.Text <> Atual("ID_Hospede").ToString Then Return
 
         If MsgBox("EXCLUIR ESTE HÓSPEDE?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "ATENÇÃO") = MsgBoxResult.No Then Return
 

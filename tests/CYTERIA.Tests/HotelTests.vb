@@ -112,6 +112,8 @@ Public Class HotelTests
             End Sub)
         f.Btn_buscar.PerformClick()
         Assert.Equal("JOAO SOUZA RG123 1", f.TXT_NM_Hospede.Text & " " & f.TXT_Documento.Text & " " & f.CB_Conveniada.SelectedValue)
+        ' Nor is the loaded guest deleted under a code typed over it.
+        f.TXT_ID_Hospede.Text = "1" : f.Btn_excluir.PerformClick() : f.TXT_ID_Hospede.Text = "2"
         Ui.Msg(DialogResult.Yes)
         f.Btn_excluir.PerformClick()
         Assert.Equal("HÓSPEDE EXCLUÍDO...", f.TXT_Status.Text & f.TXT_ID_Hospede.Text & f.TXT_NM_Hospede.Text)
