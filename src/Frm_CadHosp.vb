@@ -12,7 +12,7 @@ Public Class Frm_CadHosp
 
         Teclado.Anexar(Me)
 
-        Combo(CB_Conveniada, "SELECT ID_Cliente, ISNULL(NULLIF(NM_Fantasia, ''), NM_Cliente) AS NM_Fantasia FROM GC_Clientes WHERE IN_PesJuridica = 1 AND IN_Inativo = 0 ORDER BY 2")
+        Combo(CB_Conveniada, SQL_CONVENIADAS)
 
         TXT_NM_Hospede.CharacterCasing = CharacterCasing.Upper
         TXT_Documento.CharacterCasing = CharacterCasing.Upper

@@ -33,11 +33,7 @@ Public Class Frm_Hospd
         Capacidade = Q("QT_Capacidade")
 
         TXT_VL_Diaria.Text = Mod_BD.Moeda(Q("VL_Diaria"))
-        Mod_BD.Combo(CB_Convenio, "SELECT ID_Cliente, " &
-                                  "ISNULL(NULLIF(NM_Fantasia, ''), NM_Cliente) AS NM_Fantasia " &
-                                  "FROM GC_Clientes " &
-                                  "WHERE IN_PesJuridica = 1 AND IN_Inativo = 0 " &
-                                  "ORDER BY 2")
+        Mod_BD.Combo(CB_Convenio, Mod_BD.SQL_CONVENIADAS)
 
         MSK_Entrada.Text = Now.ToString("dd/MM/yyyy HH:mm")
 
@@ -343,7 +339,7 @@ Public Class Frm_Hospd
                                                         "@VR_ID_Hospedagem", ID_Hosp,
                                                         "@VR_ID_Item", Val(TXT_ID_Item.Text),
                                                         "@VR_QT_Item", Mod_BD.Num(TXT_Qtd.Text),
-                                                        "@VR_ID_Estoque", If(Mod_PDV.VR_GB_ID_Estoque = 0, 0, Mod_PDV.VR_GB_ID_Estoque),
+                                                        "@VR_ID_Estoque", Mod_PDV.VR_GB_ID_Estoque,
                                                         "@VR_ID_Usuario", Mod_PDV.VR_GB_ID_UserSis)) Then Exit Sub
 
             ' This keeps the procedure's message so it can be shown again after the fields are
