@@ -8,13 +8,11 @@ Public Class Cls_Criptografar
     Private VR_Senha As String = "<SENHA_CRIPTOGRAFIA>"
 
     Public Function Criptografar(ByVal VR_Texto As String) As String
-        Dim VR_TextoUn As String = ""
-        VR_TextoUn = VR_Texto
         Dim VR_AlgoRitimo As New Rfc2898DeriveBytes(VR_Senha, VR_SAL)
         Dim VR_RijndaelManaged As New RijndaelManaged
         VR_RijndaelManaged.Key = VR_AlgoRitimo.GetBytes(16)
         VR_RijndaelManaged.IV = VR_AlgoRitimo.GetBytes(16)
-        Dim VR_TextoNaBytes() As Byte = New UnicodeEncoding().GetBytes(VR_TextoUn)
+        Dim VR_TextoNaBytes() As Byte = New UnicodeEncoding().GetBytes(VR_Texto)
         Using VR_FluxoMem As New MemoryStream(VR_TextoNaBytes)
             Using VR_MemStreamCrip As New MemoryStream
                 Using VR_cripStream As New CryptoStream(VR_FluxoMem, VR_RijndaelManaged.CreateEncryptor, CryptoStreamMode.Read)
@@ -45,10 +43,10 @@ Public Class Cls_Criptografar
             VR_RijndaelManaged.Key = VR_AlgoRitimo.GetBytes(16)
             VR_RijndaelManaged.IV = VR_AlgoRitimo.GetBytes(16)
             Using VR_FluxoMem As New MemoryStream(Convert.FromBase64String(VR_TextoCriptografado))
-                Using VR_cripStream As New MemoryStream
+                Using VR_MemStreamDecrip As New MemoryStream
                     Using VR_fluxoCripto As New CryptoStream(VR_FluxoMem, VR_RijndaelManaged.CreateDecryptor, CryptoStreamMode.Read)
-                        MoveBytes(VR_fluxoCripto, VR_cripStream)
-                        Dim VR_Bytes() As Byte = VR_cripStream.ToArray()
+                        MoveBytes(VR_fluxoCripto, VR_MemStreamDecrip)
+                        Dim VR_Bytes() As Byte = VR_MemStreamDecrip.ToArray()
                         VR_Decriptografado = New UnicodeEncoding().GetString(VR_Bytes)
                     End Using
                 End Using
