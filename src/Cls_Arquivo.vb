@@ -13,7 +13,7 @@ Imports System.Net.Http
 Imports System.Data.SqlClient
 #End Region
 
-Partial Public NotInheritable Class Cls_Arquivo
+Public NotInheritable Class Cls_Arquivo
     '1 - variável --------------------------------------------------------------------------------------
     '2 - função ---------------------------------------------------------------------------------------
     '2.1 - estrutura falsa para receber dados

@@ -45,9 +45,8 @@ Public Class Frm_Menu
     ' alterna entre o modo quartos e o modo loja (comandas / mesas), conforme o tipo desta estação
     Public Sub Modo(loja As Boolean)
 
-        ' The array mixes control types, so each item is cast back to Control.
-        For Each b As Object In {flpQuartos, GB_Filtros, Btn_Checkin, Btn_Limp, Btn_InManut, Btn_FManut, Btn_Hospede}
-            DirectCast(b, Control).Visible = Not loja
+        For Each b As Control In {flpQuartos, GB_Filtros, Btn_Checkin, Btn_Limp, Btn_InManut, Btn_FManut, Btn_Hospede}
+            b.Visible = Not loja
         Next
         GB_Quarto.Text = If(loja, "Comanda", "Quarto")
         Pnl_Loja.Visible = loja
@@ -78,7 +77,7 @@ Public Class Frm_Menu
         RB_Todos.Text = "Todos (" & Quartos.Rows.Count & ")"
         ' Radios() lists RB_Todos and then the buttons in the same order as Situacoes, so Radios(i
         ' + 1) labels Situacoes(i).
-        For i = 0 To 3
+        For i = 0 To Situacoes.Length - 1
             Radios(i + 1).Text = Nome(Situacoes(i)) & " (" & Quartos.Select("DS_Situacao = '" & Situacoes(i) & "'").Length & ")"
         Next
 

@@ -132,9 +132,9 @@ Public Class Frm_Principal
     ''' </summary>
     Private Sub Frm_Principal_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
-        Dim bMsg As String = If(VR_GB_ID_Caixa > 0, "O CAIXA CONTINUA ABERTO. ", "") & "DESEJA SAIR DO CYTERIA?"
+        Dim Msg As String = If(VR_GB_ID_Caixa > 0, "O CAIXA CONTINUA ABERTO. ", "") & "DESEJA SAIR DO CYTERIA?"
 
-        If MsgBox(bMsg, vbQuestion + vbYesNo, "SAIR") = MsgBoxResult.No Then
+        If MsgBox(Msg, vbQuestion + vbYesNo, "SAIR") = MsgBoxResult.No Then
 
             e.Cancel = True
 
