@@ -82,7 +82,7 @@ Public Class Frm_CadHosp
 
         ' An empty code, or one typed without Enter, is neither New nor the guest on screen (the
         ' loaded one, or the one just saved). The text "NOVO" marks an insert and sends a null ID.
-        If TXT_ID_Hospede.Text = "" OrElse TXT_ID_Hospede.Text <> "NOVO" AndAlso TXT_ID_Hospede.Text <> If(Atual?("ID_Hospede"), ID_Hospede).ToString Then
+        If TXT_ID_Hospede.Text <> "NOVO" AndAlso TXT_ID_Hospede.Text <> If(Atual?("ID_Hospede"), ID_Hospede).ToString Then
             Avisa(TXT_Status, "ERRO: CLIQUE EM NOVO OU BUSQUE UM HÓSPEDE...")
             Return
         End If
